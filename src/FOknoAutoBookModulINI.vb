@@ -84,7 +84,7 @@ Module FOknoAutoBookModulINI
             .Option_SaveSubFolder.Checked = UniGetINI(FilePolniiPut, Razdel, "OptionSaveSubFolder", .Option_SaveSubFolder.Checked)
             .Text_SaveSubFolder.Text = UniGetINI(FilePolniiPut, Razdel, "TextSaveSubFolder", .Text_SaveSubFolder.Text)
 
-            .Check_OpenFolderPosle.CheckState = UniGetINI(FilePolniiPut, Razdel, "CheckOpenFolderPosle", .Check_OpenFolderPosle.CheckState)
+            .Check_OpenFolderPosle.Checked = UniGetINI(FilePolniiPut, Razdel, "CheckOpenFolderPosle", .Check_OpenFolderPosle.Checked)
         End With
 
     End Sub

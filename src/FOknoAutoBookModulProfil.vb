@@ -131,7 +131,6 @@ Err1:
             index = .MnuProfilCombo.SelectedIndex
 
             .MnuProfilCombo.Items.RemoveAt(index)
-            .MnuProfilCombo.Items.RemoveAt(index)
 
             ' The section is cleared before the list is rewritten, so that higher-numbered keys
             ' from the longer list do not remain.
