@@ -756,7 +756,7 @@ Public Class UserTreeView
                             ParentDragDrop = Derevofile.Nodes(Derevofile.SelectedNode.Index + 1 + ja)
                         End If
                     Else
-                        Derevofile.Nodes.Remove(FolderNode)
+                        FolderNode.Remove()
                         ParentDragDrop.Parent.Nodes.Insert(Derevofile.SelectedNode.Index + 1 + ja, FolderNode.Clone)
 
                         If ja = CountDobavit - 1 Then
@@ -890,7 +890,7 @@ Public Class UserTreeView
                             ParentDragDrop = Derevofile.Nodes(Derevofile.SelectedNode.Index + 1 + CountFolders1)
                         End If
                     Else
-                        Derevofile.Nodes.Remove(FolderNode)
+                        FolderNode.Remove()
                         ParentDragDrop.Parent.Nodes.Insert(Derevofile.SelectedNode.Index + 1 + CountFolders1, FolderNode.Clone)
                         If CountFolders1 = CountFolders - 1 Then
                             ParentDragDrop = ParentDragDrop.Parent.Nodes(Derevofile.SelectedNode.Index + 1 + CountFolders1)
@@ -1283,9 +1283,9 @@ Public Class UserTreeView
     Private Sub MnuDelete_Click(sender As Object, e As EventArgs) Handles MnuDelete.Click
         On Error Resume Next
         If Not Derevofile.SelectedNode Is Nothing Then
-            ' Remove detaches the node from whichever parent holds it, so nested nodes are deleted
-            ' as well.
-            Derevofile.Nodes.Remove(Derevofile.SelectedNode)
+            ' TreeNode.Remove detaches the node from whichever parent holds it, so nested nodes are
+            ' deleted as well (Mono's TreeNodeCollection.Remove takes only its own nodes).
+            Derevofile.SelectedNode.Remove()
         End If
     End Sub
 
@@ -1366,7 +1366,7 @@ Public Class UserTreeView
     Private Sub Button_Delete_Click(sender As Object, e As EventArgs) Handles Button_Delete.Click
         On Error Resume Next
         If Not Derevofile.SelectedNode Is Nothing Then
-            Derevofile.Nodes.Remove(Derevofile.SelectedNode)
+            Derevofile.SelectedNode.Remove()
         End If
         Derevofile.Focus()
         Exit Sub
