@@ -159,8 +159,8 @@ Friend Module Sreda
     End Sub
 
     ''' <summary>
-    ''' A PDF of blank pages, each as wide as the number given, with top-level outlines
-    ''' ("title", page) when asked.
+    ''' A PDF of blank pages, each as wide as the number given, with outlines ("title", page) when
+    ''' asked; a title that begins with ">" goes under the outline before it.
     ''' </summary>
     Public Function SozdatPdf(ByVal Put As String, ByVal Shiriny As Integer(), ParamArray Zakladki As Object()) As String
         Using D As New PdfDocument()
@@ -169,8 +169,14 @@ Friend Module Sreda
                 P.Width = PdfSharp.Drawing.XUnit.FromPoint(W)
                 P.Height = PdfSharp.Drawing.XUnit.FromPoint(400)
             Next
+            Dim Verhnyaya As PdfOutline = Nothing
             For I As Integer = 0 To Zakladki.Length - 2 Step 2
-                D.Outlines.Add(CStr(Zakladki(I)), D.Pages(CInt(Zakladki(I + 1)) - 1))
+                Dim Stranica As PdfPage = D.Pages(CInt(Zakladki(I + 1)) - 1)
+                If CStr(Zakladki(I)).StartsWith(">") Then
+                    Verhnyaya.Outlines.Add(CStr(Zakladki(I)).Substring(1), Stranica)
+                Else
+                    Verhnyaya = D.Outlines.Add(CStr(Zakladki(I)), Stranica)
+                End If
             Next
             Directory.CreateDirectory(Path.GetDirectoryName(Put))
             D.Save(Put)
