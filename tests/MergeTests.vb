@@ -195,4 +195,31 @@ Public Class MergeTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TheOutputFolderOpensWhenAskedOrWhenOpenFolderAfterIsChecked()
+        Ui.Run(Sub()
+                   Sbros()
+                   Dim Papka As String = NovayaPapka()
+                   SozdatPdf(Papka & "/a.pdf", {101})
+                   Dim Zhurnal As String = ZapisatVyzovy("xdg-open")
+                   Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(AppDomain.CurrentDomain.BaseDirectory & "/../../../../stubs") & ":" & Environment.GetEnvironmentVariable("PATH"))
+                   Programma(Sub(O)
+                                 O.DerevoUserTreeView.SubTablDobavitFileDrop({Papka & "/a.pdf"}, Nothing)
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.Yes))
+                                 O.Button_Start.PerformClick()
+                                 Assert.Equal({"Объединение завершено. Открыть папку нового файла ?"}, Ui.Dialogs)
+                                 Assert.Equal(Papka, ZhdatFail(Zhurnal).Trim())
+                                 File.Delete(Zhurnal)
+
+                                 Nastroiki().Check_ShowMsgOpenFolder.Checked = False
+                                 Nastroiki().Check_ShowMsgJob.Checked = False
+                                 O.Check_OpenFolderPosle.Checked = True
+                                 O.Button_Start.PerformClick()
+                                 Assert.Equal(1, Ui.Dialogs.Count)
+                                 Assert.Equal(Papka, ZhdatFail(Zhurnal).Trim())
+                             End Sub)
+                   Assert.True(File.Exists(Papka & "/Merge PDF (1).pdf"))
+               End Sub)
+    End Sub
+
 End Class

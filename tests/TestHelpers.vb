@@ -62,7 +62,7 @@ Friend NotInheritable Class Ui
                          Done.Set()
                      End Try
                  End Sub)
-        If Not Done.Wait(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The UI thread did not finish.")
+        If Not Done.Wait(TimeSpan.FromSeconds(40)) Then Throw New TimeoutException("The UI thread did not finish.")
         If Failure IsNot Nothing Then Failure.Throw()
     End Sub
 
@@ -139,8 +139,8 @@ Friend Module Sreda
     End Function
 
     ''' <summary>
-    ''' Starts the program behind the activation check, with a PDFLibrary of its own, runs Body once
-    ''' the main window shows, then closes the window as the user does.
+    ''' Starts the program, as a new process would, behind the activation check with a PDFLibrary of
+    ''' its own, runs Body once the main window shows, then closes the windows as the user does.
     ''' </summary>
     Public Sub Programma(ByVal Body As Action(Of FOknoAutoBook))
         Dim Failure As ExceptionDispatchInfo = Nothing
@@ -151,9 +151,13 @@ Friend Module Sreda
                                       Catch Ex As Exception
                                           Failure = ExceptionDispatchInfo.Capture(Ex)
                                       Finally
+                                          For Each F As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                              If F IsNot Glavnoe Then F.Close()
+                                          Next
                                           Glavnoe.Close()
                                       End Try
                                   End Sub
+        ZapuskProgrammi = False
         SubStartOknoAutoBook(New PDFLibrary(""))
         If Failure IsNot Nothing Then Failure.Throw()
     End Sub
