@@ -175,6 +175,10 @@ Public Class UserTreeView
 
     Private Sub Derevofile_ItemDrag(sender As Object, e As System.Windows.Forms.ItemDragEventArgs)
         On Error Resume Next
+        ' Mono's TreeView would finish the press's click-selection on a later mouse move and fail
+        ' there while DragOver keeps the selection empty, so the drag ends that click first.
+        Dim KlikMono As Reflection.FieldInfo = GetType(TreeView).GetField("select_mmove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If KlikMono IsNot Nothing Then KlikMono.SetValue(Derevofile, False)
         ' The TreeNode itself is the drag data. DragOver and DragDrop read it back by its type
         ' name.
         DoDragDrop(e.Item, DragDropEffects.Move)
