@@ -202,7 +202,7 @@ Public Class MergeTests
                    Dim Papka As String = NovayaPapka()
                    SozdatPdf(Papka & "/a.pdf", {101})
                    Dim Zhurnal As String = ZapisatVyzovy("xdg-open")
-                   Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(AppDomain.CurrentDomain.BaseDirectory & "/../../../../stubs") & ":" & Environment.GetEnvironmentVariable("PATH"))
+                   Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.GetDirectoryName(GetType(MergeTests).Assembly.Location) & "/../../../../stubs") & ":" & Environment.GetEnvironmentVariable("PATH"))
                    Programma(Sub(O)
                                  O.DerevoUserTreeView.SubTablDobavitFileDrop({Papka & "/a.pdf"}, Nothing)
                                  Ui.Answers.Enqueue(New Answer(DialogResult.Yes))
