@@ -37,7 +37,8 @@ Namespace kdmnews
             If Newest = LastRead Then Exit Sub
 
             File.WriteAllText(Path.Combine(Folder, "News.txt"), Newest & vbLf & Shown.ToString().Trim(), Text.Encoding.UTF8)
-            ShowFormNews()
+            ' At the start the news show once the program's window is up, so that they are seen over it.
+            If Owner.Handle <> IntPtr.Zero Then Owner.BeginInvoke(New MethodInvoker(AddressOf ShowFormNews))
         End Sub
 
         Public Sub ShowFormNews()

@@ -1,5 +1,6 @@
 ' Stand-in for the maker's update DLL (kdmupdate.GetUpdate): reads the newest version number that
-' the site publishes and, when it is higher than the program's, announces it and offers the site.
+' the site publishes and, when it is higher than the program's, announces it and offers to open the
+' site with the desktop's opener (xdg-open).
 Imports System.Drawing
 
 Namespace kdmupdate
@@ -14,7 +15,7 @@ Namespace kdmupdate
             Published = Published.Trim()
             If CompareVersions(Published, VersionNumber) <= 0 Then Exit Sub
             If MessageBox.Show(MsgNewVersion & " " & Published & vbCrLf & MsgOpenSite, NamePrograma, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
-                Process.Start(Site)
+                Process.Start(New ProcessStartInfo("xdg-open", """" & Site & """") With {.UseShellExecute = False})
             End If
         End Sub
 

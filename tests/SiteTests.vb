@@ -16,9 +16,11 @@ Public Class SiteTests
                        SaitPrograma = S.Adres
                        PutFileVersionSite = S.Adres & "version.txt"
                        S.Faily("version.txt") = "1.2.0" & vbLf
-                       Ui.Answers.Enqueue(New Answer(DialogResult.No))
+                       Dim Zhurnal As String = ZapisatVyzovy("xdg-open")
+                       Ui.Answers.Enqueue(New Answer(DialogResult.Yes))
                        Programma(Sub(O) Assert.Equal(1, Ui.Dialogs.Count))
                        Assert.Equal("Внимание ! Доступна новая версия программы. 1.2.0" & vbCrLf & "Открыть сайт программы ?", Ui.Dialogs(0))
+                       Assert.Equal(S.Adres, ZhdatFail(Zhurnal).Trim())
 
                        S.Faily("version.txt") = "1.0.0"
                        Programma(Sub(O) Assert.Equal(1, Ui.Dialogs.Count))
@@ -45,10 +47,12 @@ Public Class SiteTests
                        PutFileVersionSite = S.Adres & "version.txt"
                        S.Faily("news.txt") = "## 1" & vbLf & "First news" & vbLf & "## 2" & vbLf & "Вторая новость" & vbLf
                        Programma(Sub(O)
+                                     Application.DoEvents()
                                      Assert.Contains("Вторая новость", OknoNovostei().Controls.OfType(Of TextBox)().Single().Text)
                                      OknoNovostei().Close()
                                  End Sub)
                        Programma(Sub(O)
+                                     Application.DoEvents()
                                      Assert.Null(OknoNovostei())
                                      O.MnuOptions.PerformClick()
                                      Nastroiki().Button_ShowNews.PerformClick()
@@ -58,6 +62,7 @@ Public Class SiteTests
                                  End Sub)
                        S.Faily("news.txt") &= "## 3" & vbLf & "Third news" & vbLf
                        Programma(Sub(O)
+                                     Application.DoEvents()
                                      Dim Tekst As String = OknoNovostei().Controls.OfType(Of TextBox)().Single().Text
                                      Assert.Contains("Third news", Tekst)
                                      Assert.DoesNotContain("First news", Tekst)
