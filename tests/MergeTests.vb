@@ -61,17 +61,26 @@ Public Class MergeTests
                    Sbros()
                    Dim Papka As String = NovayaPapka()
                    SozdatPdf(Papka & "/s1.pdf", {101, 102}, "Intro", 1, "Body", 2, ">Detail", 2)
-                   SozdatPdf(Papka & "/s2.pdf", {201, 202}, "Appendix", 2)
+                   SozdatPdf(Papka & "/s2.pdf", {201, 202}, "Appendix", 2, "Site", 1)
+                   Using D As PdfDocument = PdfReader.Open(Papka & "/s2.pdf", PdfDocumentOpenMode.Modify)
+                       D.Outlines(0).TextColor = PdfSharp.Drawing.XColors.Red
+                       D.Outlines(0).Style = PdfOutlineStyle.Bold
+                       Dim Ssylka As New PdfDictionary(D)
+                       Ssylka.Elements.SetName("/S", "/URI")
+                       Ssylka.Elements.SetString("/URI", "http://example.org/")
+                       D.Outlines(1).Elements("/A") = Ssylka
+                       D.Save(Papka & "/s2.pdf")
+                   End Using
                    Programma(Sub(O)
                                  O.Option_NeIzmenitZakladki.Checked = True
                                  Derevo(O, Papka & "/s1.pdf", Papka & "/s2.pdf")
                                  O.Button_Start.PerformClick()
-                                 Assert.Equal("Intro@1;Body@2~{Detail@2};Appendix@4", Zakladki(Papka & "/Merge PDF.pdf"))
+                                 Assert.Equal("Intro@1;Body@2~{Detail@2};Appendix@4[F2][C1 0 0];Site@0[http://example.org/]", Zakladki(Papka & "/Merge PDF.pdf"))
 
                                  O.Option_SozdatZakladki.Checked = True
                                  O.Check_UchitivatSusestvuysieZakladki.Checked = True
                                  O.Button_Start.PerformClick()
-                                 Assert.Equal("s1@1~{Intro@1;Body@2~{Detail@2}};s2@3~{Appendix@4}", Zakladki(Papka & "/Merge PDF (1).pdf"))
+                                 Assert.Equal("s1@1~{Intro@1;Body@2~{Detail@2}};s2@3~{Appendix@4[F2][C1 0 0];Site@0[http://example.org/]}", Zakladki(Papka & "/Merge PDF (1).pdf"))
                              End Sub)
                End Sub)
     End Sub

@@ -198,8 +198,8 @@ Friend Module Sreda
     End Function
 
     ''' <summary>
-    ''' A PDF's outline tree as text: "Title@page" items separated by ";", children in braces, and
-    ''' "~" after an item shown collapsed.
+    ''' A PDF's outline tree as text: "Title@page" items separated by ";", children in braces, "~"
+    ''' after an item shown collapsed, then its style [F..], colour [C..] and link [..].
     ''' </summary>
     Public Function Zakladki(ByVal Put As String) As String
         Using D As PdfDocument = PdfReader.Open(Put, PdfDocumentOpenMode.Import)
@@ -221,6 +221,11 @@ Friend Module Sreda
             If Dest IsNot Nothing Then Nomera.TryGetValue(Dest.Elements.GetReference(0).ObjectID, Stranica)
             Dim Tekst As String = Item.Elements.GetString("/Title") & "@" & Stranica
             If Item.Elements.GetInteger("/Count") < 0 Then Tekst &= "~"
+            If Item.Elements.ContainsKey("/F") Then Tekst &= "[F" & Item.Elements.GetInteger("/F") & "]"
+            Dim Cvet As PdfArray = Item.Elements.GetArray("/C")
+            If Cvet IsNot Nothing Then Tekst &= "[C" & String.Join(" ", Cvet.Elements.Select(Function(C) CType(C, PdfNumber).ToString())) & "]"
+            Dim Deistvie As PdfDictionary = Item.Elements.GetDictionary("/A")
+            If Deistvie IsNot Nothing Then Tekst &= "[" & Deistvie.Elements.GetString("/URI") & "]"
             Dim Deti As PdfDictionary = Item.Elements.GetDictionary("/First")
             If Deti IsNot Nothing Then Tekst &= "{" & Uroven(Deti, Nomera) & "}"
             Chasti.Add(Tekst)
