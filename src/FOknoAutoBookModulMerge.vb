@@ -12,6 +12,8 @@ Module FOknoAutoBookModulMerge
         Dim FileNameRoditelFolder As String = ""
         Dim FileName As String = ""
         Dim FileFullPut As String = ""
+        Dim PervFileName As String = ""
+        Dim PervFileFullPut As String = ""
 
         Dim DocumentID As Integer
         Dim DocumentID1 As Integer
@@ -44,6 +46,8 @@ Module FOknoAutoBookModulMerge
                     FileNameRoditelFolder = DerevoListNode(H).NameRoditelFolder
                     FileName = DerevoListNode(H).Name
                     FileFullPut = DerevoListNode(H).FullPut
+                    PervFileName = FileName
+                    PervFileFullPut = FileFullPut
                     ' The main loop resumes after the first file, which is the base document every
                     ' other file is appended to.
                     NumberStartProccessFile = H + 1
@@ -169,12 +173,11 @@ Module FOknoAutoBookModulMerge
             'Сохраняем файл
             Dim NameFileSaveAs As String = ""
             Dim Prov As Boolean = False
-            ' FileName and FileFullPut now hold the last file processed, so the output folder and
-            ' suggested name come from that file, not the first.
+            ' The output folder and the suggested name come from the first file.
             If MergeSaveAs = False Then
-                NameFileSaveAs = SubSaveMergeDocPDF(FileName, FileFullPut, Prov)
+                NameFileSaveAs = SubSaveMergeDocPDF(PervFileName, PervFileFullPut, Prov)
             Else
-                NameFileSaveAs = SubSaveAsMergeDocPDF(FileName, FileFullPut, Prov)
+                NameFileSaveAs = SubSaveAsMergeDocPDF(PervFileName, PervFileFullPut, Prov)
             End If
             ' Prov is true only after a save path was produced; a cancelled dialog leaves it false
             ' and skips every message.

@@ -51,7 +51,7 @@ Public Class MergeTests
                                  Derevo(O, Papka & "/Vol", Papka & "/r.pdf")
                                  O.Button_Start.PerformClick()
                              End Sub)
-                   Assert.Equal("r@1;Vol@2~{a@2;b@3}", Zakladki(Papka & "/Vol/Merge PDF.pdf"))
+                   Assert.Equal("r@1;Vol@2~{a@2;b@3}", Zakladki(Papka & "/Merge PDF.pdf"))
                End Sub)
     End Sub
 
@@ -118,7 +118,7 @@ Public Class MergeTests
     End Sub
 
     <Fact>
-    Public Sub TheOutputGoesNextToTheLastFileIntoAChosenFolderOrIntoASubfolder()
+    Public Sub TheOutputGoesNextToTheFirstFileIntoAChosenFolderOrIntoASubfolder()
         Ui.Run(Sub()
                    Sbros()
                    Dim Papka As String = NovayaPapka()
@@ -135,30 +135,32 @@ Public Class MergeTests
                                  O.Text_SaveSubFolder.Text = "Out"
                                  O.Button_Start.PerformClick()
                              End Sub)
-                   Assert.Equal("101,102", Shiriny(Papka & "/two/Merge PDF.pdf"))
+                   Assert.Equal("101,102", Shiriny(Papka & "/one/Merge PDF.pdf"))
                    Assert.True(File.Exists(Vybor & "/Merge PDF.pdf"))
-                   Assert.True(File.Exists(Papka & "/two/Out/Merge PDF.pdf"))
-                   Assert.False(File.Exists(Papka & "/one/Merge PDF.pdf"))
+                   Assert.True(File.Exists(Papka & "/one/Out/Merge PDF.pdf"))
+                   Assert.False(File.Exists(Papka & "/two/Merge PDF.pdf"))
                End Sub)
     End Sub
 
     <Fact>
-    Public Sub SaveAsWritesTheDialogsPathAndCancelSavesNothing()
+    Public Sub SaveAsOpensAtTheFirstFileWritesTheDialogsPathAndCancelSavesNothing()
         Ui.Run(Sub()
                    Sbros()
                    Dim Papka As String = NovayaPapka()
-                   SozdatPdf(Papka & "/a.pdf", {101})
-                   SozdatPdf(Papka & "/b.pdf", {102})
+                   SozdatPdf(Papka & "/one/a.pdf", {101})
+                   SozdatPdf(Papka & "/two/b.pdf", {102})
                    Programma(Sub(O)
-                                 Derevo(O, Papka & "/a.pdf", Papka & "/b.pdf")
+                                 Derevo(O, Papka & "/one/a.pdf", Papka & "/two/b.pdf")
                                  Ui.Answers.Enqueue(New Answer(DialogResult.Cancel))
                                  O.Button_StartSaveAs.PerformClick()
-                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK, Papka & "/book.pdf"))
+                                 ' A bare name is saved in the folder that the dialog opened at.
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK, "book.pdf"))
                                  Ui.Answers.Enqueue(New Answer(DialogResult.OK))
                                  O.Button_StartSaveAs.PerformClick()
                              End Sub)
-                   Assert.Equal("101,102", Shiriny(Papka & "/book.pdf"))
-                   Assert.Equal({"a.pdf", "b.pdf", "book.pdf"}, Directory.GetFiles(Papka).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F))
+                   Assert.Equal("101,102", Shiriny(Papka & "/one/book.pdf"))
+                   Assert.Equal({"a.pdf", "book.pdf"}, Directory.GetFiles(Papka & "/one").Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F))
+                   Assert.Equal({"b.pdf"}, Directory.GetFiles(Papka & "/two").Select(Function(F) Path.GetFileName(F)))
                    Assert.Equal(Gotovo, Ui.Dialogs.Last())
                End Sub)
     End Sub
