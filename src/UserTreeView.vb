@@ -1096,9 +1096,9 @@ Public Class UserTreeView
     End Sub
     Private Sub GetFolderRecursia(ByVal PapkaPoisk As String, ByVal Filter As String, ByVal FolderNode As TreeNode)
         On Error Resume Next
-        ' Here each subfolder's files are added before its own subfolders, the opposite of the top
-        ' level.
+        ' As at the top level, each subfolder's own subfolders are added before its files.
         Dim LKD As String() = Directory.GetDirectories(PapkaPoisk, "*.*", SearchOption.TopDirectoryOnly)
+        Array.Sort(LKD, New FileNameComparer)
 
         For Each ListKatalog As String In LKD
 
@@ -1117,6 +1117,10 @@ Public Class UserTreeView
             Node.ImageIndex = 0
             Node.SelectedImageIndex = 0
 
+            ' Collapsing before and after the recursion keeps the new subtree closed.
+            Node.Collapse()
+            GetFolderRecursia(ListKatalog, Filter, Node)
+            Node.Collapse()
 
             Dim FilesDirectory As String() = Directory.GetFiles(ListKatalog, Filter, SearchOption.TopDirectoryOnly)
             If FilesDirectory.Length > 0 Then
@@ -1142,11 +1146,6 @@ Public Class UserTreeView
                 FileNode.ImageIndex = 1
                 FileNode.SelectedImageIndex = 1
             Next
-
-            ' Collapsing before and after the recursion keeps the new subtree closed.
-            Node.Collapse()
-            GetFolderRecursia(ListKatalog, Filter, Node)
-            Node.Collapse()
         Next
     End Sub
     Private Sub MnuNewFolder_Click(sender As Object, e As EventArgs) Handles MnuNewFolder.Click
@@ -1295,6 +1294,8 @@ Public Class UserTreeView
 
     Private Sub Button_ClearAll_Click(sender As Object, e As EventArgs) Handles Button_ClearAll.Click
         On Error Resume Next
+        ' Mono's Clear keeps a nested selected node, and new files would be added beneath it.
+        Derevofile.SelectedNode = Nothing
         Derevofile.Nodes.Clear()
     End Sub
 

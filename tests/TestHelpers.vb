@@ -11,7 +11,8 @@ Imports PdfSharp.Pdf.IO
 
 ''' <summary>
 ''' How a test answers the next modal dialog: its button, and text typed into it (an input box's
-''' field, or a file dialog's file name, which then presses the dialog's accept button).
+''' field, a file dialog's file name or a folder dialog's folder, which then presses the dialog's
+''' accept button).
 ''' </summary>
 Friend Class Answer
     Public Result As DialogResult
@@ -81,6 +82,13 @@ Friend NotInheritable Class Ui
                 Dim FileName As ComboBox = Controls(Of ComboBox)(F).FirstOrDefault(Function(C) C.DropDownStyle <> ComboBoxStyle.DropDownList AndAlso Not C.GetType().Name.StartsWith("Dir"))
                 If FileName IsNot Nothing AndAlso A.Result = DialogResult.OK Then
                     FileName.Text = A.Input
+                    CType(F.AcceptButton, Button).PerformClick()
+                    Continue For
+                End If
+                ' Mono's folder dialog: its tree knows the dialog, whose folder is set before OK.
+                Dim Papki As TreeView = Controls(Of TreeView)(F).FirstOrDefault()
+                If Papki IsNot Nothing AndAlso A.Result = DialogResult.OK Then
+                    CType(Papki.GetType().GetField("parentDialog", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Papki), FolderBrowserDialog).SelectedPath = A.Input
                     CType(F.AcceptButton, Button).PerformClick()
                     Continue For
                 End If

@@ -51,11 +51,11 @@ Public Class TreeTests
     End Sub
 
     <Fact>
-    Public Sub AFolderBecomesANodeWithItsPdfsInExplorerOrderAndItsSubfoldersWhenAsked()
+    Public Sub AFolderBecomesANodeWithItsPdfsInExplorerOrderAndItsSortedSubfoldersFirstWhenAsked()
         Ui.Run(Sub()
                    Sbros()
                    Dim Papka As String = Path.Combine(NovayaPapka(), "Docs")
-                   For Each Imya As String In {"file10.pdf", "file2.pdf", "File1.pdf", "Sub/x.pdf"}
+                   For Each Imya As String In {"file10.pdf", "file2.pdf", "File1.pdf", "Part10/z.pdf", "Part2/y.pdf", "Part1/w.pdf", "Part1/Deep/v.pdf"}
                        SozdatPdf(Path.Combine(Papka, Imya), {100})
                    Next
                    File.WriteAllText(Path.Combine(Papka, "notes.txt"), "")
@@ -69,7 +69,7 @@ Public Class TreeTests
                                  O.DerevoUserTreeView.Button_ClearAll.PerformClick()
                                  O.DerevoUserTreeView.Check_SubFolders.Checked = True
                                  O.DerevoUserTreeView.SubTablDobavitFileDrop({Papka}, Nothing)
-                                 Assert.Equal("Docs{Sub{x.pdf},File1.pdf,file2.pdf,file10.pdf}", Uzly(Derevo(O).Nodes))
+                                 Assert.Equal("Docs{Part1{Deep{v.pdf},w.pdf},Part2{y.pdf},Part10{z.pdf},File1.pdf,file2.pdf,file10.pdf}", Uzly(Derevo(O).Nodes))
                                  Assert.Equal(0, Derevo(O).Nodes(0).Nodes(0).ImageIndex)
                              End Sub)
                End Sub)
@@ -147,25 +147,32 @@ Public Class TreeTests
                                  Assert.True(D.DerevoFile.Nodes(3).IsExpanded)
                                  D.Button_CollapseAll.PerformClick()
                                  Assert.False(D.DerevoFile.Nodes(3).IsExpanded)
+                                 D.DerevoFile.SelectedNode = D.DerevoFile.Nodes(3).Nodes(0)
                                  D.Button_ClearAll.PerformClick()
                                  Assert.Equal(0, D.CountNode)
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK, Papka & "/b.pdf"))
+                                 O.MnuAddFile.PerformClick()
+                                 Assert.Equal("b.pdf", Uzly(D.DerevoFile.Nodes))
                              End Sub)
                End Sub)
     End Sub
 
     <Fact>
-    Public Sub CancellingTheSaveFolderDialogKeepsTheFolderText()
+    Public Sub TheSaveFolderDialogPutsTheChosenFolderInTheTextAndCancelKeepsIt()
         Ui.Run(Sub()
                    Sbros()
                    Programma(Sub(O)
                                  O.Option_SaveFolder.Checked = True
                                  Assert.True(O.Button_ViborSaveFolder.Enabled)
                                  O.Text_SaveFolder.Text = NovayaPapka()
-                                 Dim Bylo As String = O.Text_SaveFolder.Text
+                                 Dim Vybor As String = NovayaPapka()
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK, Vybor))
+                                 O.Button_ViborSaveFolder.PerformClick()
+                                 Assert.Equal(Vybor, O.Text_SaveFolder.Text)
                                  Ui.Answers.Enqueue(New Answer(DialogResult.Cancel))
                                  O.Button_ViborSaveFolder.PerformClick()
-                                 Assert.Equal(1, Ui.Dialogs.Count)
-                                 Assert.Equal(Bylo, O.Text_SaveFolder.Text)
+                                 Assert.Equal(2, Ui.Dialogs.Count)
+                                 Assert.Equal(Vybor, O.Text_SaveFolder.Text)
                              End Sub)
                End Sub)
     End Sub
