@@ -1,7 +1,7 @@
 Imports System.Configuration
 Imports AutoBookmarksPDF.DebenuPDFLibraryDLL1212
 
-Public Module ModulStart
+Module ModulStart
 
     '-------------------------------------- Старт программы -----------------------------------
     Public Sub Main()
