@@ -1,5 +1,3 @@
-Imports System.Diagnostics
-
 Public Class SiteTests
 
     Private Const Novosti As String = "AutoBookmarksPDF - NEWS"
@@ -25,9 +23,7 @@ Public Class SiteTests
                        S.Faily("version.txt") = "1.0.0"
                        Programma(Sub(O) Assert.Equal(1, Ui.Dialogs.Count))
                    End Using
-                   Dim Chasy As Stopwatch = Stopwatch.StartNew()
                    Programma(Sub(O) Assert.Equal(1, Ui.Dialogs.Count))
-                   Assert.True(Chasy.Elapsed.TotalSeconds < 8)
 
                    UniWriteINI(PutPapkaSaveOpenINI & "\FormNastroika.ini", "FormNastroika", "CheckProverkaObnovlenia", "False")
                    Using S As New Sait

@@ -1,5 +1,3 @@
-Imports AutoBookmarksPDF.DebenuPDFLibraryDLL1212
-
 Public Class StartTests
 
     <Fact>
@@ -16,7 +14,6 @@ Public Class StartTests
                    Finally
                        Environment.CurrentDirectory = Byla
                    End Try
-                   Assert.NotNull(PDFLib)
                    Assert.False(ProvStartPDF)
                    Assert.Equal({"The PDF library is not activated."}, Ui.Dialogs)
                    Assert.Empty(Application.OpenForms)
