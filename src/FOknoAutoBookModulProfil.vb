@@ -72,6 +72,8 @@ Err1:
                     For i = 0 To UBound(Ar)
                         If InStr(1, NewProfil, Ar(i)) > 0 Then Err = True
                     Next
+                    ' A name of dots alone would lead out of the Profil folder.
+                    If Replace(NewProfil, ".", "") = "" Then Err = True
 
                     If Err = True Then
                         MessageBox.Show("Error = > < | ? * / \ : "" ", NamePrograma, MessageBoxButtons.OK, MessageBoxIcon.Information)

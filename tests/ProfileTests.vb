@@ -21,8 +21,11 @@ Public Class ProfileTests
                                  O.Option_SozdatZakladki.Checked = True
                                  Ui.Answers.Enqueue(New Answer(DialogResult.OK, "Bad/Name"))
                                  Ui.Answers.Enqueue(New Answer(DialogResult.OK))
+                                 ' A name of dots alone would be the profiles' parent folder.
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK, ".."))
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK))
                                  Sohranit(O, "Work")
-                                 Assert.Equal({"Создать профиль", "Error = > < | ? * / \ : "" ", "Создать профиль", "Ok"}, Ui.Dialogs)
+                                 Assert.Equal({"Создать профиль", "Error = > < | ? * / \ : "" ", "Создать профиль", "Error = > < | ? * / \ : "" ", "Создать профиль", "Ok"}, Ui.Dialogs)
                                  Assert.Equal("Work", O.MnuProfilCombo.Text)
                                  Assert.Equal("Start", UniGetINI(Spisok(), "ListNameProfil", "0", ""))
                                  Assert.Equal("Work", UniGetINI(Spisok(), "ListNameProfil", "1", ""))
