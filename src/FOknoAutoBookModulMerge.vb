@@ -179,8 +179,8 @@ Module FOknoAutoBookModulMerge
             Else
                 NameFileSaveAs = SubSaveAsMergeDocPDF(PervFileName, PervFileFullPut, Prov)
             End If
-            ' Prov is true only after a save path was produced; a cancelled dialog leaves it false
-            ' and skips every message.
+            ' Prov is true only after the file was saved; a cancelled dialog or a failed save leaves
+            ' it false and skips every message.
             If Prov Then
                 If FOknoNastroika.Check_ShowMsgOpenFolder.Checked Then
                     If MessageBox.Show(.MSG0022.Text,
@@ -665,9 +665,8 @@ KoniecProgramma:
         MestoSaveasFolder = MestoSaveasFolder & KonecName & ".pdf"
         MestoSaveasFolder = ProverkaEstFileToNomer(MestoSaveasFolder, NoveiPutFile & KonecName)
 
-        PDFLib.SaveToFile(MestoSaveasFolder)
-
-        ProverkaSaveAsMerge = True
+        ' SaveToFile gives 1 only when the file was written.
+        ProverkaSaveAsMerge = (PDFLib.SaveToFile(MestoSaveasFolder) = 1)
         Return MestoSaveasFolder
 
     End Function
@@ -682,8 +681,7 @@ KoniecProgramma:
               .Filter = "PDF (*.pdf)|*.pdf"}
         If SaveFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             MPapkaSohranit = SaveFileDialog.FileName
-            PDFLib.SaveToFile(MPapkaSohranit)
-            ProverkaSaveAsMerge = True
+            ProverkaSaveAsMerge = (PDFLib.SaveToFile(MPapkaSohranit) = 1)
             Return MPapkaSohranit
         Else
             ' On cancel the function returns Nothing, and the caller ignores the path because the

@@ -134,7 +134,12 @@ Public Class MergeTests
                                  O.Option_SaveSubFolder.Checked = True
                                  O.Text_SaveSubFolder.Text = "Out"
                                  O.Button_Start.PerformClick()
+                                 ' A folder that cannot be made (under a file) saves nothing and says nothing.
+                                 O.Option_SaveFolder.Checked = True
+                                 O.Text_SaveFolder.Text = Papka & "/one/a.pdf"
+                                 O.Button_Start.PerformClick()
                              End Sub)
+                   Assert.Equal({Gotovo, Gotovo, Gotovo}, Ui.Dialogs)
                    Assert.Equal("101,102", Shiriny(Papka & "/one/Merge PDF.pdf"))
                    Assert.True(File.Exists(Vybor & "/Merge PDF.pdf"))
                    Assert.True(File.Exists(Papka & "/one/Out/Merge PDF.pdf"))
@@ -157,11 +162,14 @@ Public Class MergeTests
                                  Ui.Answers.Enqueue(New Answer(DialogResult.OK, "book.pdf"))
                                  Ui.Answers.Enqueue(New Answer(DialogResult.OK))
                                  O.Button_StartSaveAs.PerformClick()
+                                 ' A path that cannot be written is not reported as done.
+                                 Ui.Answers.Enqueue(New Answer(DialogResult.OK, Papka & "/one/a.pdf/book.pdf"))
+                                 O.Button_StartSaveAs.PerformClick()
                              End Sub)
                    Assert.Equal("101,102", Shiriny(Papka & "/one/book.pdf"))
                    Assert.Equal({"a.pdf", "book.pdf"}, Directory.GetFiles(Papka & "/one").Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F))
                    Assert.Equal({"b.pdf"}, Directory.GetFiles(Papka & "/two").Select(Function(F) Path.GetFileName(F)))
-                   Assert.Equal(Gotovo, Ui.Dialogs.Last())
+                   Assert.Equal({"Save As", "Save As", Gotovo, "Save As"}, Ui.Dialogs)
                End Sub)
     End Sub
 
