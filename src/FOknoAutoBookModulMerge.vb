@@ -118,7 +118,8 @@ Module FOknoAutoBookModulMerge
                     If ProverkaNapolnenie = 0 Then
                         MessageBox.Show("ERROR - " & PDFLib.LastErrorCode() & " " & FOknoAutoBook.MSGNotPosibleOpenFile.Text,
                                 NamePrograma, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        Exit Sub
+                        PDFLib.RemoveDocument(DocumentID)
+                        GoTo KoniecProgramma
                     End If
 
                     Dim SecondDocumentID As Integer = PDFLib.SelectedDocument()
@@ -159,7 +160,7 @@ Module FOknoAutoBookModulMerge
             If PrervatProverka() Then
                 PDFLib.RemoveDocument(DocumentID)
                 PDFLib.RemoveDocument(PDFLib.SelectedDocument)
-                Exit Sub
+                GoTo KoniecProgramma
             End If
 
             ' Lets the form handle pending messages, such as repainting the progress bar, before
@@ -202,8 +203,8 @@ Module FOknoAutoBookModulMerge
             End If
             PDFLib.RemoveDocument(DocumentID1)
             PDFLib.RemoveDocument(PDFLib.SelectedDocument)
-' Reached after saving and after the first file fails to load, so the interface is restored on
-' both paths.
+' Reached after saving, after a file fails to load and after Stop, so the interface is restored
+' on every path.
 KoniecProgramma:
             'Осстанавливаем интерфейс
             FOknoAutoBook.UserNewProgressBar.Value = 0
@@ -334,7 +335,8 @@ KoniecProgramma:
                         Dim Outl As Integer = PDFLib.GetOutlineID(H)
                         Dim PageOutl As Integer = PDFLib.GetOutlinePage(Outl)
                         Dim OutlsParent As Integer = PDFLib.GetParentOutline(Outl)
-                        If OutlsParent = 0 Then
+                        ' The folder bookmark found above stays on top; only the others go beneath.
+                        If OutlsParent = 0 And Outl <> ZakreplenFolder Then
                             PDFLib.MoveOutlineAfter(Outl, ZakreplenNumber4)
                         End If
                     Next
