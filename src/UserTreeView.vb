@@ -265,6 +265,7 @@ Public Class UserTreeView
 
             Dim g As Graphics = Derevofile.CreateGraphics
             ' creates a graphics interface using the Derevofile
+            g.Dispose()
 
             ' Top of folder/file
             If dragToNode.ImageIndex = 1 Then ' leaf
@@ -398,7 +399,7 @@ Public Class UserTreeView
                         If SetMapsEqual() = True Then Exit Sub
 
                         Me.Refresh()
-                        DrawFolderTopPlaceholders(dragToNode)
+                        DrawLeafBottomPlaceholders(dragToNode, Nothing)
                     Else
                         ' Over a folder with children, the middle area only toggles expansion
                         ' after a delay. It never changes the map.
@@ -512,8 +513,9 @@ Public Class UserTreeView
         g.FillPolygon(Brushes.Black, LeftTriangle)
         g.FillPolygon(Brushes.Black, RightTriangle)
 
-        g.DrawLine(New Pen(Color.Black, 2), New Point(leftPos, NodeOver.Bounds.Top), New Point(rightPos, NodeOver.Bounds.Top))
+        g.DrawLine(PlaceholderPen, New Point(leftPos, NodeOver.Bounds.Top), New Point(rightPos, NodeOver.Bounds.Top))
 
+        g.Dispose()
         Exit Sub
 
     End Sub
@@ -561,8 +563,9 @@ Public Class UserTreeView
         g.FillPolygon(Brushes.Black, LeftTriangle)
         g.FillPolygon(Brushes.Black, RightTriangle)
 
-        g.DrawLine(New Pen(Color.Black, 2), New Point(leftPos, NodeOver.Bounds.Bottom), New Point(rightPos, NodeOver.Bounds.Bottom))
+        g.DrawLine(PlaceholderPen, New Point(leftPos, NodeOver.Bounds.Bottom), New Point(rightPos, NodeOver.Bounds.Bottom))
 
+        g.Dispose()
         Exit Sub
     End Sub
 
@@ -598,8 +601,9 @@ Public Class UserTreeView
         g.FillPolygon(Brushes.Black, LeftTriangle)
         g.FillPolygon(Brushes.Black, RightTriangle)
 
-        g.DrawLine(New Pen(Color.Black, 2), New Point(leftPos, NodeOver.Bounds.Top), New Point(rightPos, NodeOver.Bounds.Top))
+        g.DrawLine(PlaceholderPen, New Point(leftPos, NodeOver.Bounds.Top), New Point(rightPos, NodeOver.Bounds.Top))
 
+        g.Dispose()
         Exit Sub
     End Sub
 
@@ -627,6 +631,7 @@ Public Class UserTreeView
 
         g.FillPolygon(Brushes.Black, ary)
 
+        g.Dispose()
         Exit Sub
     End Sub
 
@@ -640,6 +645,8 @@ Public Class UserTreeView
     ''' </summary>
     Private Const MAPSIZE As Int32 = 128
     Dim NewNodeMap As StringBuilder = New StringBuilder(MAPSIZE)
+    ' One pen for every placeholder line, so that each redraw during a drag makes none.
+    Private ReadOnly PlaceholderPen As New Pen(Color.Black, 2)
 
     Private Sub SetNewNodeMap(ByVal tnNode As TreeNode, ByVal boolBelowNode As Boolean)
         On Error Resume Next
@@ -884,6 +891,9 @@ Public Class UserTreeView
                 Next
             Next
             If AddNode = True Then
+                ' Folders without PDFs left empty slots; the rest go right after the selection.
+                FolderNodes = Array.FindAll(FolderNodes, Function(N) N IsNot Nothing)
+                CountFolders = FolderNodes.Length
                 For CountFolders1 = 0 To CountFolders - 1
                     Dim FolderNode As TreeNode = FolderNodes(CountFolders1)
 
@@ -1048,6 +1058,7 @@ Public Class UserTreeView
                 For ia = CountDropNames - 1 To 0 Step -1
 
                     Dim FolderNode As TreeNode = FolderNodes(ia)
+                    Err.Clear()
                     ' This map comes from the last DragOver over the drop point, not from
                     ' ActiveNode.
                     Dim TokTok() As String = NodeMap.Split("|")
@@ -1071,8 +1082,8 @@ Public Class UserTreeView
                             ' selection.
                             ActiveNode = Nodez(Integer.Parse(TokTok(TokTok.Length - 1)))
 
-                            'finally, we remove we node we dragged
-                            FolderNode.Remove()
+                            'finally, we remove we node we dragged; after a failed map it stays where it was added
+                            If Err.Number = 0 Then FolderNode.Remove()
                         End If
                     End If
                 Next
