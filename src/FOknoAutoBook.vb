@@ -52,7 +52,8 @@ Public Class FOknoAutoBook
         '----------------------------------------------------
         Dim cargs() As String = Environment.GetCommandLineArgs
         'Показываем на экран
-        If cargs(0) = "Show" Then
+        ' Index 0 is the program's own path; the arguments follow it.
+        If cargs.Length > 1 AndAlso cargs(1) = "Show" Then
             Me.Show()
             Me.WindowState = FormWindowState.Normal
         End If

@@ -34,13 +34,13 @@ Module ModulAPIUnicode
         On Error Resume Next
         ' Overwrite is True, so an existing target is replaced.
         File.Copy(PutFailOriginal, PutFailNew, True)
-        Return True
+        Return Err.Number = 0
     End Function
     Public Function UnicodeMoveFile(ByVal PutFailOriginal As String, ByVal PutFailNew As String) As Boolean
         On Error Resume Next
-        ' File.Move fails if the target exists. The error is swallowed and True is still returned.
+        ' File.Move fails if the target exists, and then False is returned.
         File.Move(PutFailOriginal, PutFailNew)
-        Return True
+        Return Err.Number = 0
     End Function
 
     Public Function UnicodeNaitiPapku(ByVal strPathName As String) As Boolean
@@ -71,7 +71,7 @@ Module ModulAPIUnicode
     Public Function UnicodeCopyFolder(ByVal PutFailOriginal As String, ByVal PutFailNew As String) As Boolean
         On Error Resume Next
         My.Computer.FileSystem.CopyDirectory(PutFailOriginal, PutFailNew)
-        Return True
+        Return Err.Number = 0
     End Function
 
     Public Function UnicodeCountFileAllFolder(ByVal strPathName As String, ByVal type As String) As Integer

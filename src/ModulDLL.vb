@@ -10,7 +10,7 @@ Module ModulDLL
         ' a different csn.
         Dim csn As Integer = Int(-6 * Rnd()) + 9 ' от 9 до 3
         Dim cultnew As New CultureInfo("en-US")
-        Dim parsedDate As String = Date.ParseExact(Date.Today, "dd.MM.yyyy", cultnew)
+        Dim parsedDate As String = Date.Today.ToString("dd.MM.yyyy", cultnew)
         Dim chisla() As String = parsedDate.Split(".")
         Dim pr1 As Integer = chisla(0)
         Dim pr2 As Integer = chisla(1)
