@@ -209,14 +209,12 @@ Public Class UserTreeView
                     'now here it gets a little fun - we'll break up that map
                     'string into its numbers and use them as item collections
 
-                    Dim TokTok() As String = NodeMap.Split("|")
+                    Dim MapIndexes() As String = NodeMap.Split("|")
                     Dim Nodez As TreeNodeCollection = Derevofile.Nodes
                     Dim i As Int32 = 0
-                    Do While i < TokTok.Length() - 1
-                        Nodez = (Nodez(Integer.Parse(TokTok(i))).Nodes)
-                        ' Only the increment matters here. i goes up by one, and the Math.Min
-                        ' result is discarded.
-                        Math.Min(System.Threading.Interlocked.Increment(i), i - 1)
+                    Do While i < MapIndexes.Length() - 1
+                        Nodez = Nodez(Integer.Parse(MapIndexes(i))).Nodes
+                        i += 1
                     Loop
 
                     'now we add the node, bypassing the level checking that happens in the add method -
@@ -229,8 +227,8 @@ Public Class UserTreeView
                         ' was built while the dragged node was still in the tree. Removing it
                         ' afterwards shifts later siblings up by one, so the clone ends up just
                         ' above the node the placeholder was drawn at.
-                        Nodez.Insert(Integer.Parse(TokTok(TokTok.Length - 1)), CType(draggedNode.Clone, TreeNode))
-                        Derevofile.SelectedNode = Nodez(Integer.Parse(TokTok(TokTok.Length - 1)))
+                        Nodez.Insert(Integer.Parse(MapIndexes(MapIndexes.Length - 1)), CType(draggedNode.Clone, TreeNode))
+                        Derevofile.SelectedNode = Nodez(Integer.Parse(MapIndexes(MapIndexes.Length - 1)))
 
                         'finally, we remove we node we dragged
                         draggedNode.Remove()
@@ -258,14 +256,6 @@ Public Class UserTreeView
             Dim PixelsBelowTop As Int32 = Derevofile.PointToClient(Windows.Forms.Cursor.Position).Y - dragToNode.Bounds.Top
 
             ' gets where the cursor is within the new node, in pixels down from the top.
-
-            Dim NodeOffset As Int32 = Derevofile.ImageList.Images(dragToNode.ImageIndex).Size.Width + 8
-
-            ' gets the width (in pixels) of the icon
-
-            Dim g As Graphics = Derevofile.CreateGraphics
-            ' creates a graphics interface using the Derevofile
-            g.Dispose()
 
             ' Top of folder/file
             If dragToNode.ImageIndex = 1 Then ' leaf
@@ -1061,14 +1051,14 @@ Public Class UserTreeView
                     Err.Clear()
                     ' This map comes from the last DragOver over the drop point, not from
                     ' ActiveNode.
-                    Dim TokTok() As String = NodeMap.Split("|")
+                    Dim MapIndexes() As String = NodeMap.Split("|")
                     Dim Nodez As TreeNodeCollection = Derevofile.Nodes
                     Dim i As Int32 = 0
 
-                    If TokTok IsNot Nothing Then
-                        Do While i < TokTok.Length() - 1
-                            Nodez = (Nodez(Integer.Parse(TokTok(i))).Nodes)
-                            Math.Min(System.Threading.Interlocked.Increment(i), i - 1)
+                    If MapIndexes IsNot Nothing Then
+                        Do While i < MapIndexes.Length() - 1
+                            Nodez = Nodez(Integer.Parse(MapIndexes(i))).Nodes
+                            i += 1
                         Loop
 
                         'now we add the node, bypassing the level checking that happens in the add method -
@@ -1077,10 +1067,10 @@ Public Class UserTreeView
 
                         If Nodez IsNot Nothing Then
 
-                            Nodez.Insert(Integer.Parse(TokTok(TokTok.Length - 1)), CType(FolderNode.Clone, TreeNode))
+                            Nodez.Insert(Integer.Parse(MapIndexes(MapIndexes.Length - 1)), CType(FolderNode.Clone, TreeNode))
                             ' Because the loop ends at index 0, the first dropped item becomes the
                             ' selection.
-                            ActiveNode = Nodez(Integer.Parse(TokTok(TokTok.Length - 1)))
+                            ActiveNode = Nodez(Integer.Parse(MapIndexes(MapIndexes.Length - 1)))
 
                             'finally, we remove we node we dragged; after a failed map it stays where it was added
                             If Err.Number = 0 Then FolderNode.Remove()
@@ -1108,10 +1098,10 @@ Public Class UserTreeView
     Private Sub GetFolderRecursia(ByVal PapkaPoisk As String, ByVal Filter As String, ByVal FolderNode As TreeNode)
         On Error Resume Next
         ' As at the top level, each subfolder's own subfolders are added before its files.
-        Dim LKD As String() = Directory.GetDirectories(PapkaPoisk, "*.*", SearchOption.TopDirectoryOnly)
-        Array.Sort(LKD, New FileNameComparer)
+        Dim SpisokKatalogov As String() = Directory.GetDirectories(PapkaPoisk, "*.*", SearchOption.TopDirectoryOnly)
+        Array.Sort(SpisokKatalogov, New FileNameComparer)
 
-        For Each ListKatalog As String In LKD
+        For Each ListKatalog As String In SpisokKatalogov
 
             ' Subfolders with no PDF anywhere beneath them are left out.
             If System.IO.Directory.GetFiles(ListKatalog, Filter, SearchOption.AllDirectories).Length = 0 Then
