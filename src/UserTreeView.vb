@@ -4,7 +4,7 @@ Imports System.Text
 
 ''' <summary>
 ''' This control edits an ordered tree of PDF files and folders and copies its structure into
-''' DerevoListnode with GetStructureDerevo.
+''' DerevoListNode with GetStructureDerevo.
 ''' </summary>
 Public Class UserTreeView
 
@@ -64,44 +64,44 @@ Public Class UserTreeView
 
     Private Function GetCountNode() As Int32
         On Error Resume Next
-        GetCountNode = Derevofile.GetNodeCount(True)
+        GetCountNode = DerevoFile.GetNodeCount(True)
     End Function
 
     Private Function GetNameNode(ByVal Item As Int32) As String
         On Error Resume Next
-        GetNameNode = Derevofile.Nodes(Item).Text
+        GetNameNode = DerevoFile.Nodes(Item).Text
     End Function
 
     Private Function GetTagNode(ByVal Item As Int32) As String
         On Error Resume Next
-        GetTagNode = Derevofile.Nodes(Item).Tag
+        GetTagNode = DerevoFile.Nodes(Item).Tag
     End Function
 
     Public Sub GetStructureDerevo()
-        Dim CountStruc As Int32 = Derevofile.GetNodeCount(True)
+        Dim CountStruc As Int32 = DerevoFile.GetNodeCount(True)
         ' The array gets CountStruc + 1 slots. Slot 0 stays unfilled, and nodes fill slots
         ' 1..CountStruc in depth-first order. For example, 3 top-level nodes with 2 children each
         ' give a count of 9, and slots 1..9 are filled.
-        ReDim DerevoListnode(CountStruc)
+        ReDim DerevoListNode(CountStruc)
         Dim Item As Int32 = 1
-        For Each FolderNode As TreeNode In Derevofile.Nodes
-            DerevoListnode(Item).IsKoren = True
+        For Each FolderNode As TreeNode In DerevoFile.Nodes
+            DerevoListNode(Item).IsKoren = True
 
             ' This stores the image index: 0 for the folder icon, 1 for the PDF file icon.
-            DerevoListnode(Item).IsFile = FolderNode.ImageIndex
+            DerevoListNode(Item).IsFile = FolderNode.ImageIndex
             ' For top-level items and their direct files the Tag is a full path. Subfolders from
             ' GetFolderRecursia carry 0, and folders made with MnuNewFolder carry no Tag.
-            DerevoListnode(Item).FullPut = FolderNode.Tag
+            DerevoListNode(Item).FullPut = FolderNode.Tag
             ' Path.GetFileNameWithoutExtension also drops anything after the last dot in a folder
             ' name. For example, "Part.2" becomes "Part".
-            DerevoListnode(Item).Name = System.IO.Path.GetFileNameWithoutExtension(FolderNode.Text)
+            DerevoListNode(Item).Name = System.IO.Path.GetFileNameWithoutExtension(FolderNode.Text)
 
             If Not FolderNode.Parent Is Nothing Then
                 ' The parent's text is stored as displayed, extension included, unlike Name.
-                DerevoListnode(Item).NameRoditelFolder = FolderNode.Parent.Text
+                DerevoListNode(Item).NameRoditelFolder = FolderNode.Parent.Text
             Else
-                ' Nodes in Derevofile.Nodes are top-level, so this is the branch taken here.
-                DerevoListnode(Item).NameRoditelFolder = ""
+                ' Nodes in DerevoFile.Nodes are top-level, so this is the branch taken here.
+                DerevoListNode(Item).NameRoditelFolder = ""
             End If
 
             Item = Item + 1
@@ -122,16 +122,16 @@ Public Class UserTreeView
         On Error Resume Next
         For Each Folder As TreeNode In FolderNode
 
-            DerevoListnode(ItemNode).IsKoren = False
+            DerevoListNode(ItemNode).IsKoren = False
 
-            DerevoListnode(ItemNode).IsFile = Folder.ImageIndex
-            DerevoListnode(ItemNode).FullPut = Folder.Tag
-            DerevoListnode(ItemNode).Name = System.IO.Path.GetFileNameWithoutExtension(Folder.Text)
+            DerevoListNode(ItemNode).IsFile = Folder.ImageIndex
+            DerevoListNode(ItemNode).FullPut = Folder.Tag
+            DerevoListNode(ItemNode).Name = System.IO.Path.GetFileNameWithoutExtension(Folder.Text)
 
             If Not Folder.Parent Is Nothing Then
-                DerevoListnode(ItemNode).NameRoditelFolder = Folder.Parent.Text
+                DerevoListNode(ItemNode).NameRoditelFolder = Folder.Parent.Text
             Else
-                DerevoListnode(ItemNode).NameRoditelFolder = ""
+                DerevoListNode(ItemNode).NameRoditelFolder = ""
             End If
 
             ItemNode = ItemNode + 1
@@ -148,29 +148,29 @@ Public Class UserTreeView
         InitializeComponent()
         ' Добавьте все инициализирующие действия после вызова InitializeComponent().
         ' DragDrop
-        AddHandler Derevofile.MouseDown, New System.Windows.Forms.MouseEventHandler(AddressOf Derevofile_MouseDown)
-        AddHandler Derevofile.DragOver, New System.Windows.Forms.DragEventHandler(AddressOf Derevofile_DragOver)
-        AddHandler Derevofile.DragEnter, New System.Windows.Forms.DragEventHandler(AddressOf Derevofile_DragEnter)
-        AddHandler Derevofile.ItemDrag, New System.Windows.Forms.ItemDragEventHandler(AddressOf Derevofile_ItemDrag)
-        AddHandler Derevofile.DragDrop, New System.Windows.Forms.DragEventHandler(AddressOf Derevofile_DragDrop)
+        AddHandler DerevoFile.MouseDown, New System.Windows.Forms.MouseEventHandler(AddressOf Derevofile_MouseDown)
+        AddHandler DerevoFile.DragOver, New System.Windows.Forms.DragEventHandler(AddressOf Derevofile_DragOver)
+        AddHandler DerevoFile.DragEnter, New System.Windows.Forms.DragEventHandler(AddressOf Derevofile_DragEnter)
+        AddHandler DerevoFile.ItemDrag, New System.Windows.Forms.ItemDragEventHandler(AddressOf Derevofile_ItemDrag)
+        AddHandler DerevoFile.DragDrop, New System.Windows.Forms.DragEventHandler(AddressOf Derevofile_DragDrop)
 
         ' Index 0 is the folder icon, so nodes without their own index show as folders.
-        Derevofile.ImageIndex = 0
-        Derevofile.SelectedImageIndex = 0
+        DerevoFile.ImageIndex = 0
+        DerevoFile.SelectedImageIndex = 0
     End Sub
 
     Private Sub TXT_NameTree_Click(sender As Object, e As EventArgs) Handles TXT_NameTree.Click
         On Error Resume Next
         ' Clicking the label clears the selection, so the next added items go to the end of the
         ' top level.
-        Derevofile.SelectedNode = Nothing
+        DerevoFile.SelectedNode = Nothing
     End Sub
     ' начало DragDrop
 
     Private Sub Derevofile_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
         On Error Resume Next
         ' Set the drag node, select the item under the mouse pointer
-        Derevofile.SelectedNode = Derevofile.GetNodeAt(e.X, e.Y)
+        DerevoFile.SelectedNode = DerevoFile.GetNodeAt(e.X, e.Y)
     End Sub
 
     Private Sub Derevofile_ItemDrag(sender As Object, e As System.Windows.Forms.ItemDragEventArgs)
@@ -178,7 +178,7 @@ Public Class UserTreeView
         ' Mono's TreeView would finish the press's click-selection on a later mouse move and fail
         ' there while DragOver keeps the selection empty, so the drag ends that click first.
         Dim KlikMono As Reflection.FieldInfo = GetType(TreeView).GetField("select_mmove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        If KlikMono IsNot Nothing Then KlikMono.SetValue(Derevofile, False)
+        If KlikMono IsNot Nothing Then KlikMono.SetValue(DerevoFile, False)
         ' The TreeNode itself is the drag data. DragOver and DragDrop read it back by its type
         ' name.
         DoDragDrop(e.Item, DragDropEffects.Move)
@@ -196,7 +196,7 @@ Public Class UserTreeView
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             ' Nothing when dropped below the last node. The files then go to the end of the top
             ' level.
-            Dim dragToNode As TreeNode = Derevofile.GetNodeAt(Derevofile.PointToClient(Windows.Forms.Cursor.Position))
+            Dim dragToNode As TreeNode = DerevoFile.GetNodeAt(DerevoFile.PointToClient(Windows.Forms.Cursor.Position))
             Dim DropNames() As String = e.Data.GetData(DataFormats.FileDrop)
             SubTablDobavitFileDrop(DropNames, dragToNode)
         Else
@@ -210,7 +210,7 @@ Public Class UserTreeView
                     'string into its numbers and use them as item collections
 
                     Dim MapIndexes() As String = NodeMap.Split("|")
-                    Dim Nodez As TreeNodeCollection = Derevofile.Nodes
+                    Dim Nodez As TreeNodeCollection = DerevoFile.Nodes
                     Dim i As Int32 = 0
                     Do While i < MapIndexes.Length() - 1
                         Nodez = Nodez(Integer.Parse(MapIndexes(i))).Nodes
@@ -228,7 +228,7 @@ Public Class UserTreeView
                         ' afterwards shifts later siblings up by one, so the clone ends up just
                         ' above the node the placeholder was drawn at.
                         Nodez.Insert(Integer.Parse(MapIndexes(MapIndexes.Length - 1)), CType(draggedNode.Clone, TreeNode))
-                        Derevofile.SelectedNode = Nodez(Integer.Parse(MapIndexes(MapIndexes.Length - 1)))
+                        DerevoFile.SelectedNode = Nodez(Integer.Parse(MapIndexes(MapIndexes.Length - 1)))
 
                         'finally, we remove we node we dragged
                         draggedNode.Remove()
@@ -242,10 +242,10 @@ Public Class UserTreeView
 
     Private Sub Derevofile_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
         On Error Resume Next
-        Dim dragToNode As TreeNode = Derevofile.GetNodeAt(Derevofile.PointToClient(Windows.Forms.Cursor.Position))
+        Dim dragToNode As TreeNode = DerevoFile.GetNodeAt(DerevoFile.PointToClient(Windows.Forms.Cursor.Position))
         Dim draggedNode As TreeNode = e.Data.GetData("System.Windows.Forms.TreeNode")
 
-        Derevofile.SelectedNode = Nothing
+        DerevoFile.SelectedNode = Nothing
 
         ' The target is accepted if it is not the dragged node, or if it is the dragged node and
         ' the last child of a parent. The latter lets the node move out to the parent's level.
@@ -253,7 +253,7 @@ Public Class UserTreeView
 
             ' This is the cursor offset inside the target row. The top/bottom zones below are
             ' measured from it.
-            Dim PixelsBelowTop As Int32 = Derevofile.PointToClient(Windows.Forms.Cursor.Position).Y - dragToNode.Bounds.Top
+            Dim PixelsBelowTop As Int32 = DerevoFile.PointToClient(Windows.Forms.Cursor.Position).Y - dragToNode.Bounds.Top
 
             ' gets where the cursor is within the new node, in pixels down from the top.
 
@@ -313,7 +313,7 @@ Public Class UserTreeView
                         If dragToNode.Index = dragToNode.Parent.Nodes.Count - 1 Then
                             ' then the target node is a child of a parent AND is the last node of that parent
 
-                            Dim PixelsSpacerLeft As Int32 = Derevofile.PointToClient(Windows.Forms.Cursor.Position).X
+                            Dim PixelsSpacerLeft As Int32 = DerevoFile.PointToClient(Windows.Forms.Cursor.Position).X
                             ' gets the current x coordinate of the cursor (curpoint.x is outside of the derevoview bounds)
 
                             If PixelsSpacerLeft < dragToNode.Bounds.Left Then
@@ -323,7 +323,7 @@ Public Class UserTreeView
 
                                 NodeNew = dragToNode.Parent
 
-                                If PixelsSpacerLeft < (NodeNew.Bounds.Left - Derevofile.ImageList.Images(NodeNew.ImageIndex).Size.Width) Then
+                                If PixelsSpacerLeft < (NodeNew.Bounds.Left - DerevoFile.ImageList.Images(NodeNew.ImageIndex).Size.Width) Then
                                     'another awesome check - since you can only copout one level at a time, you can't fly
                                     'straight to the top
 
@@ -471,14 +471,14 @@ Public Class UserTreeView
         On Error Resume Next
         ' Draw a line with end arrows above the indicated NodeOver.
 
-        Dim g As Graphics = Derevofile.CreateGraphics
+        Dim g As Graphics = DerevoFile.CreateGraphics
         ' The line starts left of the icon. With a 16-pixel-wide image it begins 24 pixels left of
         ' the text bounds.
-        Dim NodeOffset As Int32 = Derevofile.ImageList.Images(NodeOver.ImageIndex).Size.Width + 8
+        Dim NodeOffset As Int32 = DerevoFile.ImageList.Images(NodeOver.ImageIndex).Size.Width + 8
 
         Dim leftPos As Int32 = NodeOver.Bounds.Left - NodeOffset
 
-        Dim rightPos As Int32 = Derevofile.Width - 4
+        Dim rightPos As Int32 = DerevoFile.Width - 4
 
         ' These five points form a small arrow at the left end pointing into the line. The right
         ' arrow mirrors it.
@@ -513,16 +513,16 @@ Public Class UserTreeView
     Private Sub DrawLeafBottomPlaceholders(ByVal NodeOver As TreeNode, ByVal ParentDragDrop As TreeNode)
         On Error Resume Next
         ' same as top placeholders, except for nodeover.bounds.bottom and below nodeover
-        Dim g As Graphics = Derevofile.CreateGraphics
+        Dim g As Graphics = DerevoFile.CreateGraphics
 
-        Dim NodeOffset As Int32 = Derevofile.ImageList.Images(NodeOver.ImageIndex).Size.Width + 8
+        Dim NodeOffset As Int32 = DerevoFile.ImageList.Images(NodeOver.ImageIndex).Size.Width + 8
 
         Dim leftPos As Int32
         If Not ParentDragDrop Is Nothing Then
 
             ' When dropping out to a parent's level, the line starts at that parent's indentation
             ' to show the level the node will land on.
-            leftPos = ParentDragDrop.Bounds.Left - (Derevofile.ImageList.Images(ParentDragDrop.ImageIndex).Size.Width + 8)
+            leftPos = ParentDragDrop.Bounds.Left - (DerevoFile.ImageList.Images(ParentDragDrop.ImageIndex).Size.Width + 8)
 
         Else
 
@@ -530,7 +530,7 @@ Public Class UserTreeView
 
         End If
 
-        Dim rightPos As Int32 = Derevofile.Width - 4
+        Dim rightPos As Int32 = DerevoFile.Width - 4
 
         Dim LeftTriangle As Point() = New Point() _
         {
@@ -563,12 +563,12 @@ Public Class UserTreeView
         On Error Resume Next
         ' Draw a line with end arrows above the indicated NodeOver.
 
-        Dim g As Graphics = Derevofile.CreateGraphics
-        Dim NodeOffset As Int32 = Derevofile.ImageList.Images(NodeOver.ImageIndex).Size.Width + 8
+        Dim g As Graphics = DerevoFile.CreateGraphics
+        Dim NodeOffset As Int32 = DerevoFile.ImageList.Images(NodeOver.ImageIndex).Size.Width + 8
 
         Dim leftPos As Int32 = NodeOver.Bounds.Left - NodeOffset
 
-        Dim rightPos As Int32 = Derevofile.Width - 4
+        Dim rightPos As Int32 = DerevoFile.Width - 4
 
         Dim LeftTriangle As Point() = New Point() _
         {
@@ -602,7 +602,7 @@ Public Class UserTreeView
 
         ' draws a black arrow pointing toward the node from the right.
 
-        Dim g As Graphics = Derevofile.CreateGraphics
+        Dim g As Graphics = DerevoFile.CreateGraphics
 
         ' The arrow sits 6 pixels right of the node text and points back at it.
         Dim rightPos As Int32 = NodeOver.Bounds.Right + 6
@@ -697,14 +697,14 @@ Public Class UserTreeView
         On Error Resume Next
         ' The selection decides placement. With nothing selected, files go to the end of the top
         ' level; otherwise they become siblings right after the selection.
-        Dim ParentDragDrop As TreeNode = Derevofile.SelectedNode
+        Dim ParentDragDrop As TreeNode = DerevoFile.SelectedNode
 
         Dim SaveFile As New OpenFileDialog
         SaveFile.Filter = "PDF Files|*.pdf"
         SaveFile.Multiselect = True
         If SaveFile.ShowDialog() = DialogResult.OK Then
 
-            Derevofile.BeginUpdate()
+            DerevoFile.BeginUpdate()
             Dim CountDobavit As Int32 = SaveFile.FileNames.Length
             UserNewProgressBar.Visible = True
             UserNewProgressBar.Maximum = CountDobavit
@@ -722,10 +722,10 @@ Public Class UserTreeView
 
                 Dim FolderNode As New TreeNode(NameItemDir)
                 If ParentDragDrop Is Nothing Then
-                    Derevofile.Nodes.Add(FolderNode)
+                    DerevoFile.Nodes.Add(FolderNode)
                 Else
                     If ParentDragDrop.Parent Is Nothing Then
-                        Derevofile.Nodes.Add(FolderNode)
+                        DerevoFile.Nodes.Add(FolderNode)
                     Else
                         ' A nested selection first receives the files as children. The loop below
                         ' moves them to be its siblings.
@@ -746,22 +746,22 @@ Public Class UserTreeView
                 For ja = 0 To CountDobavit - 1
                     Dim FolderNode As TreeNode = FolderNodes(ja)
                     If ParentDragDrop.Parent Is Nothing Then
-                        Derevofile.Nodes.Remove(FolderNode)
+                        DerevoFile.Nodes.Remove(FolderNode)
                         ' The selection's index stays fixed because every insert lands after it.
                         ' With the selection at 2 and three files, they go to 3, 4 and 5 in dialog
                         ' order.
-                        Derevofile.Nodes.Insert(Derevofile.SelectedNode.Index + 1 + ja, FolderNode.Clone)
+                        DerevoFile.Nodes.Insert(DerevoFile.SelectedNode.Index + 1 + ja, FolderNode.Clone)
                         If ja = CountDobavit - 1 Then
                             ' The last inserted node becomes the selection, so a further add
                             ' continues after it.
-                            ParentDragDrop = Derevofile.Nodes(Derevofile.SelectedNode.Index + 1 + ja)
+                            ParentDragDrop = DerevoFile.Nodes(DerevoFile.SelectedNode.Index + 1 + ja)
                         End If
                     Else
                         FolderNode.Remove()
-                        ParentDragDrop.Parent.Nodes.Insert(Derevofile.SelectedNode.Index + 1 + ja, FolderNode.Clone)
+                        ParentDragDrop.Parent.Nodes.Insert(DerevoFile.SelectedNode.Index + 1 + ja, FolderNode.Clone)
 
                         If ja = CountDobavit - 1 Then
-                            ParentDragDrop = ParentDragDrop.Parent.Nodes(Derevofile.SelectedNode.Index + 1 + ja)
+                            ParentDragDrop = ParentDragDrop.Parent.Nodes(DerevoFile.SelectedNode.Index + 1 + ja)
                         End If
                     End If
                 Next
@@ -769,8 +769,8 @@ Public Class UserTreeView
                 ParentDragDrop = FolderNodes(CountDobavit - 1)
             End If
 
-            Derevofile.SelectedNode = ParentDragDrop
-            Derevofile.EndUpdate()
+            DerevoFile.SelectedNode = ParentDragDrop
+            DerevoFile.EndUpdate()
             If ParentDragDrop IsNot Nothing Then
                 If ParentDragDrop.IsVisible = False Then
                     ' This scrolls to the node above a hidden selection so that the selection
@@ -790,7 +790,7 @@ Public Class UserTreeView
     ' Добавить папку
     Public Sub DialogDobavitFolder()
         On Error Resume Next
-        Dim ParentDragDrop As TreeNode = Derevofile.SelectedNode
+        Dim ParentDragDrop As TreeNode = DerevoFile.SelectedNode
 
         Dim SubFolder As Boolean = Check_SubFolders.Checked
         Dim FilterPDF As String = "*.pdf"
@@ -798,7 +798,7 @@ Public Class UserTreeView
         Dim ChengePapki As String() = ClassFolderSelectDialog.ShowMultiple(FOknoAutoBook.Handle, "", "Select a folder").FileNames
 
         If ChengePapki.Length > 0 Then
-            Derevofile.BeginUpdate()
+            DerevoFile.BeginUpdate()
             Dim CountFolders As Int32 = ChengePapki.Length
             UserNewProgressBar.Visible = True
             UserNewProgressBar.Maximum = CountFolders
@@ -827,10 +827,10 @@ Public Class UserTreeView
 
                 Dim FolderNode As New TreeNode(NameItemDir)
                 If ParentDragDrop Is Nothing Then
-                    Derevofile.Nodes.Add(FolderNode)
+                    DerevoFile.Nodes.Add(FolderNode)
                 Else
                     If ParentDragDrop.Parent Is Nothing Then
-                        Derevofile.Nodes.Add(FolderNode)
+                        DerevoFile.Nodes.Add(FolderNode)
                     Else
                         ParentDragDrop.Nodes.Add(FolderNode)
                     End If
@@ -888,16 +888,16 @@ Public Class UserTreeView
                     Dim FolderNode As TreeNode = FolderNodes(CountFolders1)
 
                     If ParentDragDrop.Parent Is Nothing Then
-                        Derevofile.Nodes.Remove(FolderNode)
-                        Derevofile.Nodes.Insert(Derevofile.SelectedNode.Index + 1 + CountFolders1, FolderNode.Clone)
+                        DerevoFile.Nodes.Remove(FolderNode)
+                        DerevoFile.Nodes.Insert(DerevoFile.SelectedNode.Index + 1 + CountFolders1, FolderNode.Clone)
                         If CountFolders1 = CountFolders - 1 Then
-                            ParentDragDrop = Derevofile.Nodes(Derevofile.SelectedNode.Index + 1 + CountFolders1)
+                            ParentDragDrop = DerevoFile.Nodes(DerevoFile.SelectedNode.Index + 1 + CountFolders1)
                         End If
                     Else
                         FolderNode.Remove()
-                        ParentDragDrop.Parent.Nodes.Insert(Derevofile.SelectedNode.Index + 1 + CountFolders1, FolderNode.Clone)
+                        ParentDragDrop.Parent.Nodes.Insert(DerevoFile.SelectedNode.Index + 1 + CountFolders1, FolderNode.Clone)
                         If CountFolders1 = CountFolders - 1 Then
-                            ParentDragDrop = ParentDragDrop.Parent.Nodes(Derevofile.SelectedNode.Index + 1 + CountFolders1)
+                            ParentDragDrop = ParentDragDrop.Parent.Nodes(DerevoFile.SelectedNode.Index + 1 + CountFolders1)
                         End If
                     End If
                 Next
@@ -905,9 +905,9 @@ Public Class UserTreeView
                 ParentDragDrop = FolderNodes(CountFolders - 1)
             End If
 
-            Derevofile.SelectedNode = ParentDragDrop
+            DerevoFile.SelectedNode = ParentDragDrop
 
-            Derevofile.EndUpdate()
+            DerevoFile.EndUpdate()
 
             If ParentDragDrop IsNot Nothing Then
                 If ParentDragDrop.IsVisible = False Then
@@ -934,7 +934,7 @@ Public Class UserTreeView
                 Array.Sort(DropNames, New FileNameComparer)
             End If
 
-            Derevofile.BeginUpdate()
+            DerevoFile.BeginUpdate()
             Dim CountDropNames As Int32 = DropNames.Length
             UserNewProgressBar.Visible = True
             UserNewProgressBar.Maximum = CountDropNames
@@ -981,10 +981,10 @@ Public Class UserTreeView
 
                 Dim FolderNode As New TreeNode(NameItemDir)
                 If ActiveNode Is Nothing Then
-                    Derevofile.Nodes.Add(FolderNode)
+                    DerevoFile.Nodes.Add(FolderNode)
                 Else
                     If ActiveNode.Parent Is Nothing Then
-                        Derevofile.Nodes.Add(FolderNode)
+                        DerevoFile.Nodes.Add(FolderNode)
                     Else
                         ActiveNode.Nodes.Add(FolderNode)
                     End If
@@ -1052,7 +1052,7 @@ Public Class UserTreeView
                     ' This map comes from the last DragOver over the drop point, not from
                     ' ActiveNode.
                     Dim MapIndexes() As String = NodeMap.Split("|")
-                    Dim Nodez As TreeNodeCollection = Derevofile.Nodes
+                    Dim Nodez As TreeNodeCollection = DerevoFile.Nodes
                     Dim i As Int32 = 0
 
                     If MapIndexes IsNot Nothing Then
@@ -1081,9 +1081,9 @@ Public Class UserTreeView
                 ActiveNode = FolderNodes(CountDropNames - 1)
             End If
 
-            Derevofile.SelectedNode = ActiveNode
+            DerevoFile.SelectedNode = ActiveNode
 
-            Derevofile.EndUpdate()
+            DerevoFile.EndUpdate()
             If ActiveNode IsNot Nothing Then
                 If ActiveNode.IsVisible = False Then
                     ActiveNode.PrevVisibleNode.EnsureVisible()
@@ -1151,7 +1151,7 @@ Public Class UserTreeView
     End Sub
     Private Sub MnuNewFolder_Click(sender As Object, e As EventArgs) Handles MnuNewFolder.Click
         On Error Resume Next
-        Dim SelectNode As TreeNode = Derevofile.SelectedNode
+        Dim SelectNode As TreeNode = DerevoFile.SelectedNode
         ' InputBox returns "" on Cancel, so Cancel and an empty name both abort.
         Dim NewFolder As String = InputBox(MnuNewFolder.Text, MnuNewFolder.Text)
 
@@ -1173,17 +1173,17 @@ Public Class UserTreeView
         Dim ParentNode As TreeNode = SelectNode.Parent
 
         If SelectNode Is Nothing Then
-            Derevofile.Nodes.Add(NewNode)
-            Derevofile.SelectedNode = NewNode
+            DerevoFile.Nodes.Add(NewNode)
+            DerevoFile.SelectedNode = NewNode
         Else
             If ParentNode Is Nothing Then
                 ' The new folder goes right after the selection at the same level and has no Tag.
-                Derevofile.Nodes.Insert(SelectNode.Index + 1, NewNode)
+                DerevoFile.Nodes.Insert(SelectNode.Index + 1, NewNode)
 
-                Derevofile.SelectedNode = NewNode
+                DerevoFile.SelectedNode = NewNode
             Else
                 ParentNode.Nodes.Insert(SelectNode.Index + 1, NewNode)
-                Derevofile.SelectedNode = NewNode
+                DerevoFile.SelectedNode = NewNode
             End If
 
         End If
@@ -1193,7 +1193,7 @@ Public Class UserTreeView
 
     Private Sub MnuRename_Click(sender As Object, e As EventArgs) Handles MnuRename.Click
         On Error Resume Next
-        Dim SelectedNode As TreeNode = Derevofile.SelectedNode
+        Dim SelectedNode As TreeNode = DerevoFile.SelectedNode
         If Not SelectedNode Is Nothing Then
             Dim NewNameNode As String = InputBox(SelectedNode.Text, MnuRename.Text, Path.GetFileNameWithoutExtension(SelectedNode.Text))
             If NewNameNode = "" Then Exit Sub
@@ -1201,9 +1201,9 @@ Public Class UserTreeView
             ' Folders keep the typed name. Files get ".pdf" back, since the prompt offered the
             ' name without it.
             If SelectedNode.ImageIndex = 0 Then
-                Derevofile.SelectedNode.Text = NewNameNode
+                DerevoFile.SelectedNode.Text = NewNameNode
             Else
-                Derevofile.SelectedNode.Text = NewNameNode + ".pdf"
+                DerevoFile.SelectedNode.Text = NewNameNode + ".pdf"
             End If
         End If
         Exit Sub
@@ -1211,11 +1211,11 @@ Public Class UserTreeView
 
     Private Sub MnuUp_Click(sender As Object, e As EventArgs) Handles MnuUp.Click
         On Error Resume Next
-        If Derevofile.SelectedNode Is Nothing Then
+        If DerevoFile.SelectedNode Is Nothing Then
             Exit Sub
         End If
 
-        Dim SelectedNode As TreeNode = Derevofile.SelectedNode
+        Dim SelectedNode As TreeNode = DerevoFile.SelectedNode
         Dim Parent As TreeNode = SelectedNode.Parent
         Dim tv As TreeView = SelectedNode.TreeView
 
@@ -1228,7 +1228,7 @@ Public Class UserTreeView
             If Index > 0 Then
                 Parent.Nodes.RemoveAt(Index)
                 Parent.Nodes.Insert(Index - 1, SelectedNode)
-                Derevofile.SelectedNode = SelectedNode
+                DerevoFile.SelectedNode = SelectedNode
             End If
 
         Else
@@ -1238,7 +1238,7 @@ Public Class UserTreeView
                 If Index > 0 Then
                     tv.Nodes.RemoveAt(Index)
                     tv.Nodes.Insert(Index - 1, SelectedNode)
-                    Derevofile.SelectedNode = SelectedNode
+                    DerevoFile.SelectedNode = SelectedNode
                 End If
             End If
 
@@ -1249,11 +1249,11 @@ Public Class UserTreeView
 
     Private Sub Down_Click(sender As Object, e As EventArgs) Handles MnuDown.Click
         On Error Resume Next
-        If Derevofile.SelectedNode Is Nothing Then
+        If DerevoFile.SelectedNode Is Nothing Then
             Exit Sub
         End If
 
-        Dim SelectedNode As TreeNode = Derevofile.SelectedNode
+        Dim SelectedNode As TreeNode = DerevoFile.SelectedNode
         Dim Parent As TreeNode = SelectedNode.Parent
         Dim tv As TreeView = SelectedNode.TreeView
 
@@ -1265,7 +1265,7 @@ Public Class UserTreeView
             If Index < Parent.Nodes.Count - 1 Then
                 Parent.Nodes.RemoveAt(Index)
                 Parent.Nodes.Insert(Index + 1, SelectedNode)
-                Derevofile.SelectedNode = SelectedNode
+                DerevoFile.SelectedNode = SelectedNode
             End If
 
         Else
@@ -1275,7 +1275,7 @@ Public Class UserTreeView
                 If Index < tv.Nodes.Count - 1 Then
                     tv.Nodes.RemoveAt(Index)
                     tv.Nodes.Insert(Index + 1, SelectedNode)
-                    Derevofile.SelectedNode = SelectedNode
+                    DerevoFile.SelectedNode = SelectedNode
                 End If
             End If
 
@@ -1286,25 +1286,25 @@ Public Class UserTreeView
 
     Private Sub MnuDelete_Click(sender As Object, e As EventArgs) Handles MnuDelete.Click
         On Error Resume Next
-        If Not Derevofile.SelectedNode Is Nothing Then
+        If Not DerevoFile.SelectedNode Is Nothing Then
             ' TreeNode.Remove detaches the node from whichever parent holds it, so nested nodes are
             ' deleted as well (Mono's TreeNodeCollection.Remove takes only its own nodes).
-            Derevofile.SelectedNode.Remove()
+            DerevoFile.SelectedNode.Remove()
         End If
     End Sub
 
     Private Sub Button_ClearAll_Click(sender As Object, e As EventArgs) Handles Button_ClearAll.Click
         On Error Resume Next
         ' Mono's Clear keeps a nested selected node, and new files would be added beneath it.
-        Derevofile.SelectedNode = Nothing
-        Derevofile.Nodes.Clear()
+        DerevoFile.SelectedNode = Nothing
+        DerevoFile.Nodes.Clear()
     End Sub
 
     Private Sub Button_Up_Click(sender As Object, e As EventArgs) Handles Button_Up.Click
         On Error Resume Next
-        If Not Derevofile.SelectedNode Is Nothing Then
+        If Not DerevoFile.SelectedNode Is Nothing Then
 
-            Dim SelectedNode As TreeNode = Derevofile.SelectedNode
+            Dim SelectedNode As TreeNode = DerevoFile.SelectedNode
             Dim Parent As TreeNode = SelectedNode.Parent
             Dim tv As TreeView = SelectedNode.TreeView
 
@@ -1315,7 +1315,7 @@ Public Class UserTreeView
                 If Index > 0 Then
                     Parent.Nodes.RemoveAt(Index)
                     Parent.Nodes.Insert(Index - 1, SelectedNode)
-                    Derevofile.SelectedNode = SelectedNode
+                    DerevoFile.SelectedNode = SelectedNode
                 End If
 
             Else
@@ -1325,22 +1325,22 @@ Public Class UserTreeView
                     If Index > 0 Then
                         tv.Nodes.RemoveAt(Index)
                         tv.Nodes.Insert(Index - 1, SelectedNode)
-                        Derevofile.SelectedNode = SelectedNode
+                        DerevoFile.SelectedNode = SelectedNode
                     End If
                 End If
 
             End If
         End If
         ' Focus goes back to the tree so the keyboard keeps working on it after the button click.
-        Derevofile.Focus()
+        DerevoFile.Focus()
         Exit Sub
     End Sub
 
     Private Sub Button_Down_Click(sender As Object, e As EventArgs) Handles Button_Down.Click
         On Error Resume Next
-        If Not Derevofile.SelectedNode Is Nothing Then
+        If Not DerevoFile.SelectedNode Is Nothing Then
 
-            Dim SelectedNode As TreeNode = Derevofile.SelectedNode
+            Dim SelectedNode As TreeNode = DerevoFile.SelectedNode
             Dim Parent As TreeNode = SelectedNode.Parent
             Dim tv As TreeView = SelectedNode.TreeView
 
@@ -1351,7 +1351,7 @@ Public Class UserTreeView
                 If Index < Parent.Nodes.Count - 1 Then
                     Parent.Nodes.RemoveAt(Index)
                     Parent.Nodes.Insert(Index + 1, SelectedNode)
-                    Derevofile.SelectedNode = SelectedNode
+                    DerevoFile.SelectedNode = SelectedNode
                 End If
 
             Else
@@ -1360,34 +1360,34 @@ Public Class UserTreeView
                     If Index < tv.Nodes.Count - 1 Then
                         tv.Nodes.RemoveAt(Index)
                         tv.Nodes.Insert(Index + 1, SelectedNode)
-                        Derevofile.SelectedNode = SelectedNode
+                        DerevoFile.SelectedNode = SelectedNode
                     End If
                 End If
             End If
         End If
-        Derevofile.Focus()
+        DerevoFile.Focus()
         Exit Sub
     End Sub
 
     Private Sub Button_Delete_Click(sender As Object, e As EventArgs) Handles Button_Delete.Click
         On Error Resume Next
-        If Not Derevofile.SelectedNode Is Nothing Then
-            Derevofile.SelectedNode.Remove()
+        If Not DerevoFile.SelectedNode Is Nothing Then
+            DerevoFile.SelectedNode.Remove()
         End If
-        Derevofile.Focus()
+        DerevoFile.Focus()
         Exit Sub
     End Sub
 
     Private Sub Button_CollapseAll_Click(sender As Object, e As EventArgs) Handles Button_CollapseAll.Click
         On Error Resume Next
-        Derevofile.CollapseAll()
-        Derevofile.Focus()
+        DerevoFile.CollapseAll()
+        DerevoFile.Focus()
     End Sub
 
     Private Sub Button_RazvernutAll_Click(sender As Object, e As EventArgs) Handles Button_RazvernutAll.Click
         On Error Resume Next
-        Derevofile.ExpandAll()
-        Derevofile.Focus()
+        DerevoFile.ExpandAll()
+        DerevoFile.Focus()
 
     End Sub
 
@@ -1414,7 +1414,7 @@ Public Class UserTreeView
 
             ' After the delay the node under the cursor is read again. The folder toggles only if
             ' the cursor is still over it.
-            Dim dragToNode As TreeNode = Derevofile.GetNodeAt(Derevofile.PointToClient(Windows.Forms.Cursor.Position))
+            Dim dragToNode As TreeNode = DerevoFile.GetNodeAt(DerevoFile.PointToClient(Windows.Forms.Cursor.Position))
 
             If ExpandNode Is dragToNode Then
                 If ExpandNode.IsExpanded Then
