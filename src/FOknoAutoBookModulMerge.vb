@@ -318,7 +318,6 @@ KoniecProgramma:
                     'Вывод на первый уровень
                     For H = CountOutlineDok - 3 To 1 Step -1
                         Dim Outl As Integer = PDFLib.GetOutlineID(H)
-                        Dim PageOutl As Integer = PDFLib.GetOutlinePage(Outl)
                         Dim OutlsParent As Integer = PDFLib.GetParentOutline(Outl)
                         If OutlsParent = 0 Then
                             PDFLib.MoveOutlineAfter(Outl, ZakreplenNumber3)
@@ -333,7 +332,6 @@ KoniecProgramma:
                     'Вывод на первый уровень
                     For H = CountOutlineDok - 2 To 1 Step -1
                         Dim Outl As Integer = PDFLib.GetOutlineID(H)
-                        Dim PageOutl As Integer = PDFLib.GetOutlinePage(Outl)
                         Dim OutlsParent As Integer = PDFLib.GetParentOutline(Outl)
                         ' The folder bookmark found above stays on top; only the others go beneath.
                         If OutlsParent = 0 And Outl <> ZakreplenFolder Then
@@ -351,7 +349,6 @@ KoniecProgramma:
                 'Вывод на первый уровень
                 For H = CountOutlineDok - 2 To 1 Step -1
                     Dim Outl As Integer = PDFLib.GetOutlineID(H)
-                    Dim PageOutl As Integer = PDFLib.GetOutlinePage(Outl)
                     Dim OutlsParent As Integer = PDFLib.GetParentOutline(Outl)
                     If OutlsParent = 0 Then
                         PDFLib.MoveOutlineAfter(Outl, ZakreplenNumber3)
@@ -465,12 +462,12 @@ KoniecProgramma:
 
                 If FirstOutlineCount > 0 Then
                     FOknoAutoBook.UserNewProgressBar.TextString = 1
-                    ' Mfafd holds the source bookmark IDs by index from 1 to FirstOutlineCount, so
-                    ' a parent ID can be turned back into its index.
-                    Dim Mfafd(FirstOutlineCount) As Integer
+                    ' MassivOutlineID holds the source bookmark IDs by index from 1 to
+                    ' FirstOutlineCount, so a parent ID can be turned back into its index.
+                    Dim MassivOutlineID(FirstOutlineCount) As Integer
                     For I = 1 To FirstOutlineCount
                         FirstI = PDFLib.GetOutlineID(I)
-                        Mfafd(I) = FirstI
+                        MassivOutlineID(I) = FirstI
                     Next I
 
                     FOknoAutoBook.UserNewProgressBar.TextString = 2
@@ -528,7 +525,7 @@ KoniecProgramma:
 
                         Dim ZakladkaParent As Integer = 0
                         ZakladkaParent = PDFLib.GetParentOutline(FirstI)
-                        ID = GetMassivOutlineIndex(Mfafd, ZakladkaParent)
+                        ID = GetMassivOutlineIndex(MassivOutlineID, ZakladkaParent)
                         If ID > 0 Then
                             ' A copied bookmark's parent index in the merged document is its
                             ' parent's source index plus the bookmarks that existed before
