@@ -232,11 +232,7 @@ Public Class FOknoAutoBook
         Dim TextTXT As String = Text_SaveFolder.Text
         ' A folder that does not exist is not passed as the starting folder. The dialog gets an
         ' empty start instead.
-        If IO.Directory.Exists(TextTXT) Then
-            TextTXT = TextTXT
-        Else
-            TextTXT = ""
-        End If
+        If Not IO.Directory.Exists(TextTXT) Then TextTXT = ""
 
         TextTXT = ClassFolderSelectDialog.ShowOne(Me.Handle, TextTXT, "Select a folder").FileName
 

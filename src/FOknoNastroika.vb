@@ -19,7 +19,7 @@ Public Class FOknoNastroika
     ''' Closing by the user only hides the dialog, so this instance and its checkbox states remain
     ''' for SaveNastroiki and the next time it is shown.
     ''' </summary>
-    Private Sub FAOknoNastroika_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FOknoNastroika_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         On Error Resume Next
         If Not Owner Is Nothing Then
             Owner.Enabled = True

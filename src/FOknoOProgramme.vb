@@ -3,7 +3,7 @@ Public Class FOknoOProgramme
     Private Sub FOknoOProgramme_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error Resume Next
         ' Centres on the owner: owner X 100, width 800, window width 400 gives X 300.
-        If Me.Owner IsNot Nothing Then Me.Location = New Point(CInt(Me.Owner.[Location].X + Me.Owner.Width / 2 - Me.Width / 2), CInt(Me.Owner.[Location].Y + Me.Owner.Height / 2 - Me.Height / 2))
+        If Me.Owner IsNot Nothing Then Me.Location = New Point(Me.Owner.Location.X + Me.Owner.Width / 2 - Me.Width / 2, Me.Owner.Location.Y + Me.Owner.Height / 2 - Me.Height / 2)
 
         TXT_Name.Text = NamePrograma
         TXT_Versia.Text = VersionPrograma
@@ -37,14 +37,13 @@ Public Class FOknoOProgramme
     Private Sub FOknoOProgramme_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
         On Error Resume Next
         If Me.Owner IsNot Nothing Then
-            Me.Location = New Point(CInt(Me.Owner.[Location].X + Me.Owner.Width / 2 - Me.Width / 2), CInt(Me.Owner.[Location].Y + Me.Owner.Height / 2 - Me.Height / 2))
+            Me.Location = New Point(Me.Owner.Location.X + Me.Owner.Width / 2 - Me.Width / 2, Me.Owner.Location.Y + Me.Owner.Height / 2 - Me.Height / 2)
         End If
     End Sub
 
     Private Sub Label_Site_Click(sender As Object, e As EventArgs) Handles TXT_Site.Click
         On Error Resume Next
-        Dim m As Integer
-        m = ShellExecute(Me.Handle.ToInt32, "open", TXT_Site.Text, "", "", 5)
+        ShellExecute(Me.Handle.ToInt32, "open", TXT_Site.Text, "", "", SW_SHOW)
     End Sub
 
 End Class

@@ -105,10 +105,8 @@ Module ModulAPIUnicode
     Public Sub UnicodeOpenFileFolder(ByVal PutFail As String)
         On Error Resume Next
         If UnicodeNaitiFail(PutFail) = True Then
-            Dim argPROC As String = "explorer"
             ' "/select," opens the containing folder with the file highlighted.
-            Dim argPARAM As String = "/select, " & PutFail
-            Process.Start(argPROC, argPARAM)
+            Process.Start("explorer", "/select, " & PutFail)
         End If
     End Sub
 
