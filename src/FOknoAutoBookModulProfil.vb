@@ -66,7 +66,7 @@ Err1:
                         End If
                     Next
 
-                    Dim Ar() As String = New String() {">", "<", "|", "?", "*", "/", "\", ":", Chr(34)}
+                    Dim Ar() As String = New String() {">", "<", "|", "?", "*", "/", "\", ":", ControlChars.Quote}
                     Dim Err As Boolean = False
 
                     For i = 0 To UBound(Ar)
@@ -179,18 +179,18 @@ Err1:
         Dim FilesIni As String
         FilesIni = PutPapkaSaveOpenINI & "\" & "ProfilList.ini"
         Dim NameStroka As String = ""
-        Dim ll As Integer = 0
+        Dim NomerStroka As Integer = 0
 
         Do
 
             ' A missing key returns "0" and is skipped. The scan does not stop at the first gap
             ' and always reads keys 0 to 200.
-            NameStroka = UniGetINI(FilesIni, "ListNameProfil", ll, "0")
+            NameStroka = UniGetINI(FilesIni, "ListNameProfil", NomerStroka, "0")
             ' "Start" is never added from the file.
             If NameStroka <> "0" And NameStroka <> "Start" Then FOknoAutoBook.MnuProfilCombo.Items.Add(NameStroka)
 
-            ll = ll + 1
-            If ll = 201 Then Exit Do
+            NomerStroka = NomerStroka + 1
+            If NomerStroka = 201 Then Exit Do
 
         Loop
 

@@ -4,7 +4,7 @@ Module ModulAPI
     ''' KeyPress filter: digits and Backspace pass, any other key becomes 0.
     ''' </summary>
     Public Function ProverkaTolkoCifra(ByVal KeyAscii As Short) As Short
-        If (KeyAscii >= Asc("0") And KeyAscii <= Asc("9")) Or KeyAscii = 8 Then
+        If (KeyAscii >= Asc("0") And KeyAscii <= Asc("9")) Or KeyAscii = Keys.Back Then
             Return KeyAscii
         End If
         Return 0

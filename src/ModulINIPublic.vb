@@ -22,8 +22,8 @@ Module ModulINIPublic
         sValue = ParamVal
         ' An INI value must be one line. CR and LF become spaces, so the rest of the value cannot
         ' turn into a separate line.
-        sValue = Replace(sValue, Chr(13), " ")
-        sValue = Replace(sValue, Chr(10), " ")
+        sValue = Replace(sValue, vbCr, " ")
+        sValue = Replace(sValue, vbLf, " ")
         x = WritePrivateProfileString(sSection, sKey, sValue, sINIFile)
     End Sub
 
